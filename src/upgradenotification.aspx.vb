@@ -1,0 +1,4 @@
+Partial Class upgrades_upgradenotification
+    Inherits System.Web.UI.Page
+
+End Class
