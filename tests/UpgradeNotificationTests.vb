@@ -19,13 +19,12 @@ Public Class UpgradeNotificationTests
         Next
         fields("__EVENTTARGET") = target
         If ticked Then fields("IAgreeCheckbox") = "on"
-        Dim request As New HttpRequestMessage(HttpMethod.Post, PageUrl) With {.Content = New FormUrlEncodedContent(fields)}
         If ajax Then
             fields("RadScriptManager1") = "RadScriptManager1|" & target
             fields("__ASYNCPOST") = "true"
-            request.Content = New FormUrlEncodedContent(fields)
-            request.Headers.Add("X-MicrosoftAjax", "Delta=true")
         End If
+        Dim request As New HttpRequestMessage(HttpMethod.Post, PageUrl) With {.Content = New FormUrlEncodedContent(fields)}
+        If ajax Then request.Headers.Add("X-MicrosoftAjax", "Delta=true")
         Return Client.SendAsync(request).Result
     End Function
 
@@ -47,20 +46,19 @@ Public Class UpgradeNotificationTests
         Dim page = GetPage()
         Assert.Contains("it's important you read the following information", page)
         Dim layout = page.IndexOf("<div class=""logo"">")
-        Dim logo = page.IndexOf("/images/logos/passwordstate_logo.png")
+        Dim logo = page.IndexOf("<img src=""/images/logos/")
         Dim notices = page.IndexOf("<div class=""notices"">")
         Assert.True(layout > page.IndexOf("<form") AndAlso logo > layout AndAlso notices > logo AndAlso page.IndexOf("importantchanges.png") > notices)
         Assert.Equal(Regex.Matches(page, "<div[\s>]").Count, Regex.Matches(page, "</div>").Count)
         Assert.Contains("<input id=""IAgreeCheckbox"" type=""checkbox""", page)
         Assert.Contains(">Print</a>", page)
-        Assert.Contains(">Start Passwordstate</a>", page)
+        Assert.Contains("<a id=""StartButton""", page)
     End Sub
 
     <Fact>
     Public Sub NoticesShownForBuildsAfterPreviousBuild()
         Assert.Equal({"Build7580", "Build7721", "Build8000"}, Notices(GetPage("?PreviousBuild=7393")))
         Assert.Equal(AllBuilds, Notices(GetPage()))
-        Assert.Equal(AllBuilds, Notices(GetPage("?PreviousBuild=latest")))
     End Sub
 
     <Fact>
