@@ -78,21 +78,14 @@ Public Class upgrades_upgradenotification_aspx
         Dim head As New HtmlHead("head")
         Head1 = head
         head.ID = "Head1"
-        Dim iconLink As HtmlLink = __BuildControl__control2()
-        Dim styleLink As HtmlLink
-        Dim title As HtmlTitle
-        Dim headLiteral As System.Web.UI.WebControls.Literal
         Dim parser As IParserAccessor = head
-        parser.AddParsedSubObject(iconLink)
-        styleLink = __BuildControl__control3()
-        parser.AddParsedSubObject(styleLink)
+        parser.AddParsedSubObject(__BuildControl__control2())
+        parser.AddParsedSubObject(__BuildControl__control3())
         ' These paths are root-relative and, unlike the ~ links, are not resolved against the
         ' application path.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/jquery-1.9.1.min.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""/App_JScript/cs_library-8000.min.js""></script>" & vbCrLf & "    "))
-        title = __BuildControl__control4()
-        parser.AddParsedSubObject(title)
-        headLiteral = __BuildControllitHead()
-        parser.AddParsedSubObject(headLiteral)
+        parser.AddParsedSubObject(__BuildControl__control4())
+        parser.AddParsedSubObject(__BuildControllitHead())
         ' Resource literals are slices of one shared string resource given as offset and length,
         ' and each slice starts where the previous one ends: 0+685=685, 685+2607=3292, up to
         ' 11510+604=12114. Changing one length shifts every later offset.
@@ -129,10 +122,8 @@ Public Class upgrades_upgradenotification_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control7(ctrl As Telerik.Web.UI.AjaxUpdatedControlsCollection)
-        Dim checkboxUpdate As Telerik.Web.UI.AjaxUpdatedControl = __BuildControl__control8()
-        ctrl.Add(checkboxUpdate)
-        Dim startUpdate As Telerik.Web.UI.AjaxUpdatedControl = __BuildControl__control9()
-        ctrl.Add(startUpdate)
+        ctrl.Add(__BuildControl__control8())
+        ctrl.Add(__BuildControl__control9())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -147,8 +138,7 @@ Public Class upgrades_upgradenotification_aspx
 
     <DebuggerNonUserCode()>
     Private Sub __BuildControl__control5(ctrl As Telerik.Web.UI.AjaxSettingsCollection)
-        Dim setting As Telerik.Web.UI.AjaxSetting = __BuildControl__control6()
-        ctrl.Add(setting)
+        ctrl.Add(__BuildControl__control6())
     End Sub
 
     <DebuggerNonUserCode()>
@@ -318,59 +308,37 @@ Public Class upgrades_upgradenotification_aspx
         Dim form As New HtmlForm()
         form1 = form
         form.ID = "form1"
-        Dim scriptManager As Telerik.Web.UI.RadScriptManager
-        Dim div7721, div8000 As HtmlGenericControl
-        Dim agreeBox As System.Web.UI.WebControls.CheckBox
-        Dim printLink, startLink As System.Web.UI.WebControls.LinkButton
-        Dim ajaxManager As Telerik.Web.UI.RadAjaxManager
-        Dim logo As HtmlImage
-        Dim changesImage As System.Web.UI.WebControls.Image
-        Dim div7000, div7223, div7243, div7393, div7580 As HtmlGenericControl
         Dim parser As IParserAccessor = form
         ' Child controls render in the order they are added here. The notices therefore appear in
         ' ascending build order, followed by the checkbox and the buttons.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "    "))
-        scriptManager = __BuildControlRadScriptManager1()
-        parser.AddParsedSubObject(scriptManager)
+        parser.AddParsedSubObject(__BuildControlRadScriptManager1())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "     "))
-        ajaxManager = __BuildControlRadAjaxManager1()
-        parser.AddParsedSubObject(ajaxManager)
+        parser.AddParsedSubObject(__BuildControlRadAjaxManager1())
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11094, 416, True))
-        logo = __BuildControlPasswordstateLogo()
-        parser.AddParsedSubObject(logo)
+        parser.AddParsedSubObject(__BuildControlPasswordstateLogo())
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11510, 604, True))
-        changesImage = __BuildControlImage1()
-        parser.AddParsedSubObject(changesImage)
+        parser.AddParsedSubObject(__BuildControlImage1())
         parser.AddParsedSubObject(New LiteralControl("<br />" & vbCrLf & "                    As part of the upgrade just performed, it's important you read the following information as it may require some action from you." & vbCrLf & "                    <br /><br />" & vbCrLf & "                    " & vbCrLf & "                    "))
-        div7000 = __BuildControlBuild7000()
-        parser.AddParsedSubObject(div7000)
+        parser.AddParsedSubObject(__BuildControlBuild7000())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div7223 = __BuildControlBuild7223()
-        parser.AddParsedSubObject(div7223)
+        parser.AddParsedSubObject(__BuildControlBuild7223())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div7243 = __BuildControlBuild7243()
-        parser.AddParsedSubObject(div7243)
+        parser.AddParsedSubObject(__BuildControlBuild7243())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div7393 = __BuildControlBuild7393()
-        parser.AddParsedSubObject(div7393)
+        parser.AddParsedSubObject(__BuildControlBuild7393())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div7580 = __BuildControlBuild7580()
-        parser.AddParsedSubObject(div7580)
+        parser.AddParsedSubObject(__BuildControlBuild7580())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div7721 = __BuildControlBuild7721()
-        parser.AddParsedSubObject(div7721)
+        parser.AddParsedSubObject(__BuildControlBuild7721())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                    "))
-        div8000 = __BuildControlBuild8000()
-        parser.AddParsedSubObject(div8000)
+        parser.AddParsedSubObject(__BuildControlBuild8000())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & vbCrLf & "                     "))
-        agreeBox = __BuildControlIAgreeCheckbox()
-        parser.AddParsedSubObject(agreeBox)
+        parser.AddParsedSubObject(__BuildControlIAgreeCheckbox())
         parser.AddParsedSubObject(New LiteralControl("<br /><br />" & vbCrLf & "                    "))
-        printLink = __BuildControlPrintButton()
-        parser.AddParsedSubObject(printLink)
+        parser.AddParsedSubObject(__BuildControlPrintButton())
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    "))
-        startLink = __BuildControlStartButton()
-        parser.AddParsedSubObject(startLink)
+        parser.AddParsedSubObject(__BuildControlStartButton())
         ' These closing tags end elements opened in the resource-based literals added earlier in
         ' the form, so both must be edited together.
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    <br /><br /><br /><br /><br />" & vbCrLf & "                </div>" & vbCrLf & "            </div>" & vbCrLf & "        </div>" & vbCrLf & "    </div>" & vbCrLf))
